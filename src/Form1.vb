@@ -145,7 +145,7 @@ Partial Public Class Form1
 
     Private Sub btnFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFont.Click
         With FontDialog1
-            .Font = AppSettings.Font()
+            .Font = AppSettings.Font
             If .ShowDialog() = DialogResult.OK Then
                 AppSettings.Font = .Font
                 ChangeMainFont()

@@ -31,7 +31,6 @@ Namespace ToDoNS
             Me.TopMost = True
             Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
             Me.BackColor = SystemColors.Info
-            Me.Text = entry.ToDoDescription
             Me.ToDoFont = aFont
             Me.ToDoColor = aColor
         End Sub

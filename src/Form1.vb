@@ -127,14 +127,14 @@ Partial Public Class Form1
 			.ToDoSeeAlso = txtSeeAlso.Text
 			.ToDoPriority = Me.TrackBar2.Value
 		End With
-		' _currentToDo is replaced only when the entry was stored; on failure the typed values are
-		' kept.
+		' _currentToDo is replaced only when the entry was stored; on failure the window stays open
+		' with the typed values.
 		If EntryManager.AddEntrySuccessfull(_currentToDo) Then
 			AddToDoForm(_currentToDo)
 			_currentToDo = New ToDoType
+			' Close is cancelled in OnClosing, so this only fades the window out and hides it.
+			Me.Close()
 		End If
-		' Close is cancelled in OnClosing, so this only fades the window out and hides it.
-		Me.Close()
 	End Sub
 
 	Private Sub txtToDoDescription_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtToDoDescription.TextChanged
@@ -196,8 +196,8 @@ Partial Public Class Form1
 		fnote = New ToDoNote(entry, AppSettings.Font, AppSettings.Color)
 		' Opacity is kept as a percentage; 75 becomes 0.75.
 		fnote.Opacity = AppSettings.Opacity / 100.0
-		' Notes are keyed by description, and Collection keys are case-insensitive, so two tasks
-		' whose descriptions differ only in case make Add throw.
+		' Notes are keyed by description, and Collection keys are case-insensitive; EntryManager
+		' refuses a description that differs only in case, so Add never meets one.
 		NoteForms.Add(fnote, entry.ToDoDescription)
 		fnote.Show()
         ' The note is shown first so its final Width and Height are known when the stack is laid
@@ -331,6 +331,8 @@ Partial Public Class Form1
 	Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
 		Dim dummy As ToDoType
 
+		' A new description that another entry holds, in any case, leaves both entries as they are.
+		If String.Compare(txtToDoDescription.Text, _currentToDo.ToDoDescription, True) <> 0 AndAlso EntryManager.InnerCollection.Contains(txtToDoDescription.Text) Then Exit Sub
 		For Each frm In NoteForms
 			dummy = CType(frm.UnderlayingEntry, ToDoType)
 			If dummy.ToDoDescription = Me._currentToDo.ToDoDescription Then

@@ -6,7 +6,7 @@ Imports System.Diagnostics
 Public Class JobTests
 
     <Fact> Sub J1_StartShowsTabsAndTrayAndStacksSavedToDosFromFiveToOne()
-        Dim main As Form1 = Start(Line("low", 1) & vbCrLf & Line("high", 5) & Line("mid", 3), "xLocation=1000" & vbCrLf & "yLocation=10" & vbCrLf & "Opacity=50" & vbCrLf)
+        Dim main As Form1 = Start(Line("low", 1) & vbCrLf & Line("high", 5) & Line("mid", 3) & Line("LOW", 2), "xLocation=1000" & vbCrLf & "yLocation=10" & vbCrLf & "Opacity=50" & vbCrLf)
         Try
             Assert.Equal({"To Do", "Settings"}, main.TabControl1.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))
             Assert.True(main.NotifyIcon1.Visible)
@@ -39,24 +39,35 @@ Public Class JobTests
             Assert.True(WaitFor(Function() Not main.Visible))
             main.txtToDoDescription.Text = ""
             Assert.False(main.btnAdd.Enabled)
+
+            main.Visible = True
+            main.txtToDoDescription.Text = "CALL BOB"
+            main.btnAdd.PerformClick()
+            Assert.Equal({"Call Bob"}, Descriptions())
         Finally
             Finish(main)
         End Try
     End Sub
 
     <Fact> Sub J3_EditOpensTheEntryAndSaveReplacesIt()
-        Dim main As Form1 = Start(Line("Pay rent", 2), Nothing)
+        Dim main As Form1 = Start(Line("Pay rent", 2) & Line("Call Bob", 1), Nothing)
         Try
             main.Visible = False
-            Notes().Single().mnuEdit.PerformClick()
+            Notes()(0).mnuEdit.PerformClick()
             Assert.True(main.Visible AndAlso main.btnSave.Visible AndAlso Not main.btnAdd.Visible)
             Assert.Equal("Pay rent", main.txtToDoDescription.Text)
             Assert.Equal(2, main.TrackBar2.Value)
             main.txtComment.Text = "by Friday"
             main.btnSave.PerformClick()
-            Assert.Equal("Pay rent", File.ReadAllText(ListFile).TrimEnd().Split("#"c)(0))
+            Assert.StartsWith("Pay rent#", File.ReadAllLines(ListFile).Last())
             Assert.Contains("#by Friday#", File.ReadAllText(ListFile))
-            Assert.Equal("by Friday", Notes().Single().UnderlayingEntry.ToDoComment)
+            Assert.Equal("by Friday", Notes()(0).UnderlayingEntry.ToDoComment)
+
+            Notes()(0).mnuEdit.PerformClick()
+            main.txtToDoDescription.Text = "call bob"
+            main.btnSave.PerformClick()
+            Assert.Equal({"Pay rent", "Call Bob"}, Descriptions())
+            Assert.Contains("Pay rent#", File.ReadAllText(ListFile))
         Finally
             Finish(main)
         End Try

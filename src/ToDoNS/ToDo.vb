@@ -93,9 +93,9 @@ Public Class EntryManagerClass
                     _entry.ToDoSeeAlso = temp(3)
                     _entry.ToDoPriority = CType(temp(4), Int32)
 
-                    ' The description is the key, so a repeated description throws instead of
-                    ' being added.
-                    _collection.Add(_entry, _entry.ToDoDescription)
+                    ' The description is the key, and keys ignore case, so a repeated description
+                    ' is skipped and the first one kept.
+                    If Not _collection.Contains(_entry.ToDoDescription) Then _collection.Add(_entry, _entry.ToDoDescription)
                 End If
             Next
 
@@ -111,6 +111,8 @@ Public Class EntryManagerClass
     End Function
 
     Friend Function AddEntrySuccessfull(ByVal Entry As ToDoType) As Boolean
+        ' Keys ignore case, so a description already there in any case is refused.
+        If _collection.Contains(Entry.ToDoDescription) Then Return False
         ' The entry is added before saving, so it stays in memory even if the save throws.
         _collection.Add(Entry, Entry.ToDoDescription)
         Return SaveListSuccessfull()

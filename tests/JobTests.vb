@@ -43,7 +43,14 @@ Public Class JobTests
             main.Visible = True
             main.txtToDoDescription.Text = "CALL BOB"
             main.btnAdd.PerformClick()
-            Assert.Equal({"Call Bob"}, Descriptions())
+            main.txtToDoDescription.Text = "Bug #12"
+            main.txtComment.Text = "see" & vbLf & "log"
+            main.btnAdd.PerformClick()
+            Dim written As String = File.ReadAllText(ListFile)
+            Finish(main)
+            main = Start(written, Nothing)
+            Assert.Equal({"Call Bob", "Bug #12"}, Descriptions())
+            Assert.Equal("see" & vbLf & "log", Notes()(1).UnderlayingEntry.ToDoComment)
         Finally
             Finish(main)
         End Try

@@ -82,15 +82,15 @@ Public Class EntryManagerClass
             'FOR EACH LINE IN THE NEW COLLCTION
             For Each line In newfile
                 If line.Length > 0 Then
-                    ' Fields are split on "#", so no field may contain "#". A line with fewer
-                    ' than five parts throws.
+                    ' Fields are split on "#"; SaveListSuccessfull escapes "#", "%" and line
+                    ' breaks inside a field. A line with fewer than five parts throws.
                     Dim temp As String() = line.Split(CChar("#"))
-                    _entry.ToDoDescription = temp(0)
+                    _entry.ToDoDescription = UnescapeField(temp(0))
                     ' The date is parsed in the current culture, matching how
                     ' SaveListSuccessfull writes it.
                     _entry.ToDoCreated = CType(temp(1), DateTime)
-                    _entry.ToDoComment = temp(2)
-                    _entry.ToDoSeeAlso = temp(3)
+                    _entry.ToDoComment = UnescapeField(temp(2))
+                    _entry.ToDoSeeAlso = UnescapeField(temp(3))
                     _entry.ToDoPriority = CType(temp(4), Int32)
 
                     ' The description is the key, and keys ignore case, so a repeated description
@@ -126,7 +126,7 @@ Public Class EntryManagerClass
             FileOpen(1, _filename, OpenMode.Output, OpenAccess.Write, OpenShare.LockReadWrite)
 
             For Each _entry In _collection
-                Print(1, CType(_entry.ToDoDescription + "#" + CType(_entry.ToDoCreated, String) + "#" + _entry.ToDoComment + "#" + _entry.ToDoSeeAlso + "#" + CType(_entry.ToDoPriority, String) + vbNewLine, Object))
+                Print(1, CType(EscapeField(_entry.ToDoDescription) + "#" + CType(_entry.ToDoCreated, String) + "#" + EscapeField(_entry.ToDoComment) + "#" + EscapeField(_entry.ToDoSeeAlso) + "#" + CType(_entry.ToDoPriority, String) + vbNewLine, Object))
             Next
 
             Dim A As Int32() = {1}
@@ -152,10 +152,22 @@ Public Class EntryManagerClass
         FileOpen(1, _filename1, OpenMode.Append, OpenAccess.Write, OpenShare.Default)
         ' The archive line puts the completion time where the priority would be, and ends with
         ' "#".
-        Print(1, CType(entry.ToDoDescription + "#" + CType(entry.ToDoCreated, String) + "#" + entry.ToDoComment + "#" + entry.ToDoSeeAlso + "#" + CType(Now, String) + "#" + vbNewLine, Object))
+        Print(1, CType(EscapeField(entry.ToDoDescription) + "#" + CType(entry.ToDoCreated, String) + "#" + EscapeField(entry.ToDoComment) + "#" + EscapeField(entry.ToDoSeeAlso) + "#" + CType(Now, String) + "#" + vbNewLine, Object))
         FileClose(A)
 
     End Sub
+
+    ''' <summary>
+    ''' Writes "%", "#" and line breaks as %25, %23, %0D and %0A, so a field keeps to its place
+    ''' on one line.
+    ''' </summary>
+    Private Shared Function EscapeField(ByVal text As String) As String
+        Return text.Replace("%", "%25").Replace("#", "%23").Replace(vbCr, "%0D").Replace(vbLf, "%0A")
+    End Function
+
+    Private Shared Function UnescapeField(ByVal text As String) As String
+        Return text.Replace("%0A", vbLf).Replace("%0D", vbCr).Replace("%23", "#").Replace("%25", "%")
+    End Function
 
     Friend Sub MarkEntryDone(ByVal entry As ToDoType)
         ' The entry is archived first, so a failed archive write leaves it in the list.

@@ -34,54 +34,57 @@ Public Class SettingsKeeper
         'other
         Dim line As String
 
-        While Not EOF(1)
-            line = LineInput(1)
-            ' Blank lines and lines starting with # are skipped. Unknown names fall through
-            ' the Select Case and are ignored.
-            If line <> "" AndAlso Not line.Substring(0, 1) = "#" Then
-                temp = line.Split("="c)
-                name = temp(0)
-                Select Case name
-                    Case "MainFont"
-                        ' The format is Name;Size;Bold;Italic, e.g. "Verdana;16;True;False",
-                        ' as written by SaveSettings.
-                        value = temp(1).Split(";"c)
-                        Dim style As FontStyle
-                        If CBool(value(2)) = True Then
-                            style = FontStyle.Bold
-                        Else
-                            style = FontStyle.Regular
-                        End If
-                        If CBool(value(3)) = True Then
+        Try
+            While Not EOF(1)
+                line = LineInput(1)
+                ' Blank lines and lines starting with # are skipped. Unknown names fall through
+                ' the Select Case and are ignored.
+                If line <> "" AndAlso Not line.Substring(0, 1) = "#" Then
+                    temp = line.Split("="c)
+                    name = temp(0)
+                    Select Case name
+                        Case "MainFont"
+                            ' The format is Name;Size;Bold;Italic, e.g. "Verdana;16;True;False",
+                            ' as written by SaveSettings.
+                            value = temp(1).Split(";"c)
+                            Dim style As FontStyle
                             If CBool(value(2)) = True Then
-                                ' True;True gives Bold Or Italic.
-                                style = FontStyle.Bold Or FontStyle.Italic
+                                style = FontStyle.Bold
                             Else
-                                style = FontStyle.Italic
+                                style = FontStyle.Regular
                             End If
-                        End If
-                        ' CInt rounds a fractional size, so "10.5" loads as 10.
-                        Font = New Font(value(0), CInt(value(1)), style)
-                    Case "MainColor"
-                        ' The colour is a signed ARGB integer, so opaque colours are negative.
-                        ' Black is -16777216.
-                        Color = Drawing.Color.FromArgb(CInt(temp(1)))
-                    Case "xLocation"
-                        xLocation = CInt(temp(1))
-                    Case "yLocation"
-                        yLocation = CInt(temp(1))
-                    Case "Opacity"
-                        Opacity = CInt(temp(1))
-                    Case "HotkeyShowMainWindow"
-                        HotkeyShowMainWindow = CInt(temp(1))
-                    Case "HotkeyShowHide"
-                        HotkeyShowHide = CInt(temp(1))
-                End Select
-            End If
+                            If CBool(value(3)) = True Then
+                                If CBool(value(2)) = True Then
+                                    ' True;True gives Bold Or Italic.
+                                    style = FontStyle.Bold Or FontStyle.Italic
+                                Else
+                                    style = FontStyle.Italic
+                                End If
+                            End If
+                            ' CInt rounds a fractional size, so "10.5" loads as 10.
+                            Font = New Font(value(0), CInt(value(1)), style)
+                        Case "MainColor"
+                            ' The colour is a signed ARGB integer, so opaque colours are negative.
+                            ' Black is -16777216.
+                            Color = Drawing.Color.FromArgb(CInt(temp(1)))
+                        Case "xLocation"
+                            xLocation = CInt(temp(1))
+                        Case "yLocation"
+                            yLocation = CInt(temp(1))
+                        Case "Opacity"
+                            Opacity = CInt(temp(1))
+                        Case "HotkeyShowMainWindow"
+                            HotkeyShowMainWindow = CInt(temp(1))
+                        Case "HotkeyShowHide"
+                            HotkeyShowHide = CInt(temp(1))
+                    End Select
+                End If
 
-        End While
-
-        FileClose(1)
+            End While
+        Finally
+            ' The file is closed even when a line fails to convert, so file number 1 is free again.
+            FileClose(1)
+        End Try
     End Sub
 
     Private Sub SetDefaultSettings()

@@ -6,6 +6,8 @@ Imports System.Diagnostics
 Public Class JobTests
 
     <Fact> Sub J1_StartShowsTabsAndTrayAndStacksSavedToDosFromFiveToOne()
+        File.WriteAllText(ListFile, "half a line" & vbCrLf)
+        Assert.ThrowsAny(Of Exception)(Function() New EntryManagerClass With {.FileName = ListFile}.LoadSuccessfull())
         Dim main As Form1 = Start(Line("low", 1) & vbCrLf & Line("high", 5) & Line("mid", 3) & Line("LOW", 2), "xLocation=1000" & vbCrLf & "yLocation=10" & vbCrLf & "Opacity=50" & vbCrLf)
         Try
             Assert.Equal({"To Do", "Settings"}, main.TabControl1.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))

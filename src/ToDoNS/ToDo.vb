@@ -103,6 +103,7 @@ Public Class EntryManagerClass
             FileClose(A)
 
         Catch ex As Exception
+            FileClose(1)
             Throw ex
         End Try
 

@@ -16,7 +16,7 @@ End Namespace
 Public Class EntryManagerClass
 
     Private _filename As String = ""
-    Private _filename1 As String = ""
+    Private _completedfilename As String = ""
     Private _collection As Collection = New Collection
     Private _entry As ToDoType
 
@@ -32,7 +32,7 @@ Public Class EntryManagerClass
             _filename = Value
             ' The archive path is set only here, so FileName must be set before an entry is
             ' marked done.
-            _filename1 = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\cactusus.completed"
+            _completedfilename = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\cactusus.completed"
         End Set
     End Property
 
@@ -84,7 +84,7 @@ Public Class EntryManagerClass
                 If line.Length > 0 Then
                     ' Fields are split on "#"; SaveListSuccessfull escapes "#", "%" and line
                     ' breaks inside a field. A line with fewer than five parts throws.
-                    Dim temp As String() = line.Split(CChar("#"))
+                    Dim temp As String() = line.Split("#"c)
                     _entry.ToDoDescription = UnescapeField(temp(0))
                     ' The date is parsed in the current culture, matching how
                     ' SaveListSuccessfull writes it.
@@ -99,8 +99,7 @@ Public Class EntryManagerClass
                 End If
             Next
 
-            Dim A As Int32() = {1}
-            FileClose(A)
+            FileClose(1)
 
         Catch ex As Exception
             FileClose(1)
@@ -127,16 +126,13 @@ Public Class EntryManagerClass
             FileOpen(1, _filename, OpenMode.Output, OpenAccess.Write, OpenShare.LockReadWrite)
 
             For Each _entry In _collection
-                Print(1, CType(EscapeField(_entry.ToDoDescription) + "#" + CType(_entry.ToDoCreated, String) + "#" + EscapeField(_entry.ToDoComment) + "#" + EscapeField(_entry.ToDoSeeAlso) + "#" + CType(_entry.ToDoPriority, String) + vbNewLine, Object))
+                Print(1, EscapeField(_entry.ToDoDescription) + "#" + CType(_entry.ToDoCreated, String) + "#" + EscapeField(_entry.ToDoComment) + "#" + EscapeField(_entry.ToDoSeeAlso) + "#" + CType(_entry.ToDoPriority, String) + vbNewLine)
             Next
 
-            Dim A As Int32() = {1}
-            FileClose(A)
+            FileClose(1)
 
         Catch ex As Exception
             Throw ex
-        Finally
-
         End Try
 
         Return True
@@ -148,13 +144,11 @@ Public Class EntryManagerClass
     End Sub
 
     Private Sub DropEntryToFile(ByVal entry As ToDoType)
-        Dim A As Int32() = {1}
-
-        FileOpen(1, _filename1, OpenMode.Append, OpenAccess.Write, OpenShare.Default)
+        FileOpen(1, _completedfilename, OpenMode.Append, OpenAccess.Write, OpenShare.Default)
         ' The archive line puts the completion time where the priority would be, and ends with
         ' "#".
-        Print(1, CType(EscapeField(entry.ToDoDescription) + "#" + CType(entry.ToDoCreated, String) + "#" + EscapeField(entry.ToDoComment) + "#" + EscapeField(entry.ToDoSeeAlso) + "#" + CType(Now, String) + "#" + vbNewLine, Object))
-        FileClose(A)
+        Print(1, EscapeField(entry.ToDoDescription) + "#" + CType(entry.ToDoCreated, String) + "#" + EscapeField(entry.ToDoComment) + "#" + EscapeField(entry.ToDoSeeAlso) + "#" + CType(Now, String) + "#" + vbNewLine)
+        FileClose(1)
 
     End Sub
 

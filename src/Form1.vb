@@ -44,10 +44,9 @@ Partial Public Class Form1
 
 		Select Case m.Msg
 			Case 786		'WM_HOTKEY
-				Dim lowbytes As IntPtr = m.LParam
 				' The high word of lParam holds the virtual key code and the low word the
 				' modifiers; for example &H00740008 \ 65536 = &H74, which is Keys.F5.
-				Dim hotkey As Long = (lowbytes.ToInt32 \ 65536) And &HFFFFL
+				Dim hotkey As Long = (m.LParam.ToInt32 \ 65536) And &HFFFFL
                 ' Only the key code is compared, so both hotkeys must have different keys even
                 ' though both use the same modifier.
                 If hotkey = AppSettings.HotkeyShowHide Then
@@ -246,8 +245,7 @@ Partial Public Class Form1
 
 		For i As Integer = 5 To 1 Step -1
 			For Each frm In NoteForms
-                Dim act As ToDoType = DirectCast(frm.UnderlayingEntry, ToDoType)
-                If act.ToDoPriority = i Then
+                If frm.UnderlayingEntry.ToDoPriority = i Then
                     frm.SetDesktopLocation(AppSettings.xLocation - frm.Width - 5, py)
                     py = py + frm.Height
                 End If
@@ -329,13 +327,10 @@ Partial Public Class Form1
 	End Sub
 
 	Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-		Dim dummy As ToDoType
-
 		' A new description that another entry holds, in any case, leaves both entries as they are.
 		If String.Compare(txtToDoDescription.Text, _currentToDo.ToDoDescription, True) <> 0 AndAlso EntryManager.InnerCollection.Contains(txtToDoDescription.Text) Then Exit Sub
 		For Each frm In NoteForms
-			dummy = CType(frm.UnderlayingEntry, ToDoType)
-			If dummy.ToDoDescription = Me._currentToDo.ToDoDescription Then
+			If frm.UnderlayingEntry.ToDoDescription = Me._currentToDo.ToDoDescription Then
 				frm.Close()
 				Exit For
 			End If
@@ -456,8 +451,7 @@ Partial Public Class Form1
         Dim myTxt As System.Windows.Forms.TextBox
         myTxt = CType(sender, TextBox)
 
-        Dim N As Integer = e.KeyValue
-        Select Case N
+        Select Case e.KeyValue
 
             Case Keys.ControlKey		'17
                 e.Handled = True

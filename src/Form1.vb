@@ -398,7 +398,7 @@ Partial Public Class Form1
 		End Select
 	End Sub
 
-    Private Sub TrackBar2_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar2.ValueChanged
+    Private Sub TrackBar2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar2.ValueChanged
         Me.Label8.Text = "Priority: " & CStr(TrackBar2.Value)
     End Sub
 

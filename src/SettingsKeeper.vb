@@ -95,7 +95,7 @@ Public Class SettingsKeeper
         xLocation = Screen.PrimaryScreen.Bounds.Width
         yLocation = 2
         HotkeyShowHide = 0
-        HotkeyShowMainWindow = 81
+        HotkeyShowMainWindow = Keys.Q
     End Sub
 
     Public ReadOnly Property IsDefaultSettings() As Boolean
